@@ -32,6 +32,18 @@ Public Class Form1Tests
         Return form
     End Function
 
+    ' Runs a test on a Form1 that found the board on COM3 and was answered OK.
+    Private Shared Sub WithBoard(ad0 As Integer, ad1 As Integer, test As Action(Of Form1))
+        Dim board = StartBoard("COM3", ad0, ad1)
+        Try
+            Using form = ShowForm("OK")
+                test(form)
+            End Using
+        Finally
+            StopBoard(board)
+        End Try
+    End Sub
+
     Private Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Double = 5) As Boolean
         Dim deadline = Date.Now.AddSeconds(seconds)
         Do Until condition()
@@ -57,60 +69,41 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub Reading_ShowsAD0AndDropsAValueAboveTheMaximum()
-        Dim board = StartBoard("COM3", 1234, 5000)
-        Try
-            Using form = ShowForm("OK")
-                Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD0:1234"), form.MCP3202_ADC_01.Text)
-                Assert.Equal(1234, form.HScrollBar1.Value)
-                form.MCP3202_ADC_01.PerformClick()
-                Assert.False(WaitFor(Function() Not form.MCP3202_ADC_01.Text.EndsWith(":1234") OrElse form.HScrollBar1.Value <> 1234, 1), form.MCP3202_ADC_01.Text)
-            End Using
-        Finally
-            StopBoard(board)
-        End Try
+        WithBoard(1234, 5000, Sub(form)
+                                  Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD0:1234"), form.MCP3202_ADC_01.Text)
+                                  Assert.Equal(1234, form.HScrollBar1.Value)
+                                  form.MCP3202_ADC_01.PerformClick()
+                                  Assert.False(WaitFor(Function() Not form.MCP3202_ADC_01.Text.EndsWith(":1234") OrElse form.HScrollBar1.Value <> 1234, 1), form.MCP3202_ADC_01.Text)
+                              End Sub)
     End Sub
 
     <Fact>
     Public Sub Channel_EachClickSwitchesAD0AndAD1()
-        Dim board = StartBoard("COM3", 1234, 3000)
-        Try
-            Using form = ShowForm("OK")
-                Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD0:1234"), form.MCP3202_ADC_01.Text)
-                form.MCP3202_ADC_01.PerformClick()
-                Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD1:3000" AndAlso form.HScrollBar1.Value = 3000), form.MCP3202_ADC_01.Text)
-                form.MCP3202_ADC_01.PerformClick()
-                Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD0:1234"), form.MCP3202_ADC_01.Text)
-            End Using
-        Finally
-            StopBoard(board)
-        End Try
+        WithBoard(1234, 3000, Sub(form)
+                                  Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD0:1234"), form.MCP3202_ADC_01.Text)
+                                  form.MCP3202_ADC_01.PerformClick()
+                                  Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD1:3000" AndAlso form.HScrollBar1.Value = 3000), form.MCP3202_ADC_01.Text)
+                                  form.MCP3202_ADC_01.PerformClick()
+                                  Assert.True(WaitFor(Function() form.MCP3202_ADC_01.Text = "MCP3202 AD0:1234"), form.MCP3202_ADC_01.Text)
+                              End Sub)
     End Sub
 
     <Fact>
     Public Sub Resize_ButtonSpansTheWindowLess16()
-        Dim board = StartBoard("COM3", 1, 2)
-        Try
-            Using form = ShowForm("OK")
-                form.Width = 500
-                Assert.Equal(484, form.MCP3202_ADC_01.Width)
-            End Using
-        Finally
-            StopBoard(board)
-        End Try
+        WithBoard(1, 2, Sub(form)
+                            form.Width = 500
+                            Assert.Equal(484, form.MCP3202_ADC_01.Width)
+                        End Sub)
     End Sub
 
     <Fact>
     Public Sub Close_ClosesThePort()
-        Dim board = StartBoard("COM3", 1, 2)
-        Try
-            Dim openWhenClosed As Boolean = True
-            Dim form = ShowForm("OK")
-            Assert.True(form.SerialPort1.IsOpen)
-            AddHandler form.FormClosed, Sub() openWhenClosed = form.SerialPort1.IsOpen
-            form.Close()
-            Assert.False(openWhenClosed)
-        Finally
-            StopBoard(board)
-        End Try
+        WithBoard(1, 2, Sub(form)
+                            Dim openWhenClosed As Boolean = True
+                            Assert.True(form.SerialPort1.IsOpen)
+                            AddHandler form.FormClosed, Sub() openWhenClosed = form.SerialPort1.IsOpen
+                            form.Close()
+                            Assert.False(openWhenClosed)
+                        End Sub)
     End Sub
 End Class
