@@ -43,8 +43,8 @@ searcj_COM:
 
     Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
         Dim iv(0) As Byte
-        ' More than two bytes must be waiting, so exactly two bytes wait for the next tick.
-        If SerialPort1.BytesToRead > 2 Then
+        ' One sample, two bytes, must be waiting.
+        If SerialPort1.BytesToRead >= 2 Then
             Try
                 iv(0) = SerialPort1.ReadByte
                 ' High byte comes first: 0x0F, 0xA0 gives 15*256+160 = 4000. A value above the
