@@ -6,7 +6,7 @@ Public Class Form1
         Dim ii As Integer = 1
 ' Tries COM1 upward. A port that fails to open or is declined moves on, and a failure past COM50
 ' ends the program.
-searcj_COM:
+search_COM:
         Try
             SerialPort1.PortName = "COM" & ii
             SerialPort1.Open()
@@ -25,7 +25,7 @@ searcj_COM:
             End If
         End Try
         ii = ii + 1
-        If bb = False Then GoTo searcj_COM
+        If bb = False Then GoTo search_COM
 
         Timer1.Enabled = True
         MCP3202_ADC_01.Size = New Size(Me.Size.Width - 16, MCP3202_ADC_01.Size.Height)
