@@ -2,30 +2,30 @@ Imports System.IO.Ports
 Public Class Form1
     Dim ADC01 As Byte = 0
     Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim bb As Boolean
-        Dim ii As Integer = 1
+        Dim portChosen As Boolean
+        Dim portNumber As Integer = 1
 ' Tries COM1 upward. A port that fails to open or is declined moves on, and a failure past COM50
 ' ends the program.
 search_COM:
         Try
-            SerialPort1.PortName = "COM" & ii
+            SerialPort1.PortName = "COM" & portNumber
             SerialPort1.Open()
-            If (MessageBox.Show("已找到可用的COM" & ii & " RS232介面" & vbCrLf & "是否要使用?", "搜尋RS232介面", MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.OK) Then
-                bb = True
-                Me.Text = Me.Text & "(使用COM" & ii & ")"
+            If (MessageBox.Show("已找到可用的COM" & portNumber & " RS232介面" & vbCrLf & "是否要使用?", "搜尋RS232介面", MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.OK) Then
+                portChosen = True
+                Me.Text = Me.Text & "(使用COM" & portNumber & ")"
                 SerialPort1.ReadExisting()
                 SerialPort1.ReadExisting()
             Else
                 SerialPort1.Close()
             End If
         Catch ex As Exception
-            If (ii > 50) Then
+            If (portNumber > 50) Then
                 MessageBox.Show("已找不到可用的RS232介面", "搜尋RS232介面", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End
             End If
         End Try
-        ii = ii + 1
-        If bb = False Then GoTo search_COM
+        portNumber = portNumber + 1
+        If portChosen = False Then GoTo search_COM
 
         Timer1.Enabled = True
         MCP3202_ADC_01.Size = New Size(Me.Size.Width - 16, MCP3202_ADC_01.Size.Height)
