@@ -42,14 +42,14 @@ search_COM:
 
 
     Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
-        Dim iv(0) As Byte
+        Dim highByte As Byte
         ' One sample, two bytes, must be waiting.
         If SerialPort1.BytesToRead >= 2 Then
             Try
-                iv(0) = SerialPort1.ReadByte
+                highByte = SerialPort1.ReadByte
                 ' High byte comes first: 0x0F, 0xA0 gives 15*256+160 = 4000. A value above the
                 ' Maximum of 4105 throws, and the catch drops the buffered bytes.
-                HScrollBar1.Value = iv(0) * 256 + SerialPort1.ReadByte
+                HScrollBar1.Value = highByte * 256 + SerialPort1.ReadByte
                 If ADC01 = 0 Then MCP3202_ADC_01.Text = "MCP3202 AD0:" & HScrollBar1.Value
                 If ADC01 = 1 Then MCP3202_ADC_01.Text = "MCP3202 AD1:" & HScrollBar1.Value
             Catch ex As Exception
