@@ -60,11 +60,11 @@ search_COM:
     End Sub
 
     Private Sub MCP3202_ADC_01_Click(sender As System.Object, e As System.EventArgs) Handles MCP3202_ADC_01.Click
-        Dim iv(0) As Byte
+        Dim buffer(0) As Byte
         ' Text still naming AD0 means switch to channel 1, so the byte sent is always 0 or 1.
         If InStr(MCP3202_ADC_01.Text, "AD0") > 0 Then ADC01 = 1 Else ADC01 = 0
-        iv(0) = ADC01
-        SerialPort1.Write(iv, 0, 1)
+        buffer(0) = ADC01
+        SerialPort1.Write(buffer, 0, 1)
         System.Threading.Thread.Sleep(2)
     End Sub
 End Class
